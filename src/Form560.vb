@@ -158,6 +158,7 @@ Public Class Form560
     End Sub
 
     Private Sub WriteRegValues()
+        RegWrite("Out of Range", "no")
         ' Label texts are used as registry value names, so editing a label changes the key
         ' written.
         CheckWrite(Label1.Text, TextBox1.Text, "v", 1.5D, "1.5v")          'type v
@@ -177,7 +178,6 @@ Public Class Form560
         If RegRead(key) <> data Then
             RegWrite(key, data)
         End If
-        RegWrite("Out of Range", "no")
         Select Case type
             Case "v"                         'regular voltage type
                 ' Out of range beyond ±5% of nominal, e.g. 5 V alarms above 5.25 or below 4.75.

@@ -146,6 +146,7 @@ WaitReady:
 
     Private Sub WriteRegValues()
 
+        RegWrite("Out of Range", "no")
         CheckWrite(Label1.Text, TextBox1.Text, "t", 100, "CPU Temperature")
         CheckWrite(Label2.Text, TextBox2.Text, "t", 85, "System temperature")
         CheckWrite(Label3.Text, TextBox3.Text, "f", 6000, "Fan Speed CPU")
@@ -163,9 +164,6 @@ WaitReady:
     Private Sub CheckWrite(ByVal key As String, ByVal data As String, ByVal type As String, ByVal limit As Decimal, ByVal desc As String)
         ' A reading is written only when it differs from the stored value.
         If RegRead(key) <> data Then RegWrite(key, data)
-        ' The flag is reset on every call, so after WriteRegValues it holds the result of the last
-        ' check run.
-        RegWrite("Out of Range", "no")
         Select Case type
             Case "v"
                 ' A voltage passes within ±5% of its limit. For a limit of 5 that is 4.75 to 5.25

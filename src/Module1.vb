@@ -36,7 +36,7 @@ Module Module1
 		ReadBiosMemory()
 
         ' The first matching signature wins, so order matters; it also sets Biosrev.
-        If CheckForJ2("NORVORA-560 Bios Rev:", 17, 3) = True Then
+        If CheckForJ2("NORVORA-560 Bios Rev:", 22, 3) = True Then
             model = "560"
             Form560.Text = Form560.Text & " " & model & " " & version
             System.Windows.Forms.Application.Run(Form560)
