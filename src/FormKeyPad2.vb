@@ -1,8 +1,7 @@
 Public Class FormKeyPad2
 
     Private Sub Digit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button0.Click, Button1.Click, Button2.Click, Button3.Click, Button4.Click, Button5.Click, Button6.Click, Button7.Click, Button8.Click, Button9.Click
-        ' Five digits at most, so the interval in milliseconds stays a valid timer interval.
-        If TextBox1.TextLength < 5 Then TextBox1.Text &= sender.Text
+        TextBox1.Text &= sender.Text
     End Sub
 
     Private Sub ButtonClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonClear.Click
@@ -13,7 +12,7 @@ Public Class FormKeyPad2
         ' An empty entry or 0 is no timer interval, and each form's Load takes a stored 0 as a
         ' first run, so nothing is stored and the keypad stays open.
         If Val(TextBox1.Text) = 0 Then Exit Sub
-        RegWrite("interval", CStr(Val(TextBox1.Text)))
+        RegWrite("interval", Val(TextBox1.Text))
         RestartTimers()
     End Sub
 
