@@ -103,11 +103,23 @@ WaitReady:
     End Function
 
     Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
-        ' Both timers stop while reading and GoDoIt restarts them, so the next tick is timed from
-        ' the end of this poll.
+        ' Timer1 stops while reading and GoDoIt restarts it, so the next tick is timed from the end
+        ' of this poll. Timer2 runs on, so the stored interval is still read.
         Timer1.Stop()
-        Timer2.Stop()
         GoDoIt()
+    End Sub
+
+    Private Sub Timer2_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer2.Tick
+        ' Polled so a change to the stored interval takes effect without a restart; Stop then
+        ' Start restarts the countdown.
+        interval = RegRead("interval")
+        If interval * 1000 <> Timer1.Interval Then
+            Timer1.Interval = interval * 1000
+            TextBox12.Text = interval
+            Timer1.Stop()
+            Timer1.Start()
+        End If
+
     End Sub
 
     Private Sub GoDoIt()

@@ -30,4 +30,20 @@ Public Class KeyPadTests
         End Try
     End Sub
 
+    <Fact>
+    Sub The_keypad_on_the_650_applies_the_seconds_to_its_refresh()
+        Fresh()
+        Dim f As Form650 = Forms.Form650
+        f.Show()
+        Try
+            Touch(f.TextBox12)
+            Forms.FormKeyPad2.Button2.PerformClick() : Forms.FormKeyPad2.ButtonOK.PerformClick()
+            Assert.Equal("2", RegRead("interval"))
+            PumpUntil(Function() f.TextBox12.Text = "2", 7)
+            Assert.Equal(2000, f.Timer1.Interval)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
