@@ -19,7 +19,10 @@ stubs/bin/debug: stubs/debug.c
 stubs/bin/libinpout32.so: stubs/inpout32.c
 	mkdir -p stubs/bin && gcc -Wall -O2 -shared -fPIC -o $@ $<
 
-stubs: stubs/bin/debug stubs/bin/libinpout32.so
+stubs/bin/cmd: stubs/cmd.c
+	mkdir -p stubs/bin && gcc -Wall -O2 -o $@ $<
+
+stubs: stubs/bin/cmd stubs/bin/debug stubs/bin/libinpout32.so
 
 test: stubs
 	xvfb-run -a dotnet test tests

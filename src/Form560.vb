@@ -139,7 +139,9 @@ Public Class Form560
         Application.DoEvents()
         Call WriteRegValues()    'write temp and fan limits to registry
         Label13.Hide()
-        Timer1.Start()
+        ' A touch on the interval box during DoEvents stops Timer2 and opens the keypad; the keypad
+        ' restarts both timers when it closes.
+        If Timer2.Enabled Then Timer1.Start()
     End Sub
 
     Private Sub DisplayData()

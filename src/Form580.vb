@@ -79,8 +79,12 @@ Public Class Form580
         TextBox9.Text = cputemp
         TextBox10.Text = systemp
         ' The raw value is a period count, so a larger value means a slower fan; 160 gives 491520
-        ' / 160 = 3072.
-        TextBox11.Text = Math.Truncate(491520 / fanspeed)
+        ' / 160 = 3072. A count of 0 (no fan, or a stopped one) is shown as 0 RPM.
+        If fanspeed = 0 Then
+            TextBox11.Text = 0
+        Else
+            TextBox11.Text = Math.Truncate(491520 / fanspeed)
+        End If
 
         Button2.Focus()
 
@@ -98,7 +102,9 @@ Public Class Form580
         Display580Data()
         WriteRegValues()
         Label13.Hide()
-        Timer1.Start()
+        ' A touch on the interval box during GetTemps' DoEvents stops Timer2 and opens the keypad;
+        ' the keypad restarts both timers when it closes.
+        If Timer2.Enabled Then Timer1.Start()
 
     End Sub
 

@@ -136,17 +136,24 @@ WaitReady:
         TextBox9.Text = Format(CDec(Read_WPC8763_EC(162) * 3.3 / &H100), "#.#0")
         TextBox10.Text = Format(CDec(Read_WPC8763_EC(163) * 3.3 / &H100) * 11, "##.0")
 
-        ' &HFF is shown as "Off". Otherwise RPM = 1350000 / (2 × raw), so raw 90 gives 7500.
-        If Read_WPC8763_EC(179) = &HFF Then
+        ' &HFF is shown as "Off", and 0 (a stopped fan, or a read that timed out) as 0 RPM.
+        ' Otherwise RPM = 1350000 / (2 × raw), so raw 90 gives 7500. Each fan is read once.
+        Dim fan As Byte = Read_WPC8763_EC(179)
+        If fan = &HFF Then
             TextBox3.Text = "Off"
+        ElseIf fan = 0 Then
+            TextBox3.Text = 0
         Else
-            TextBox3.Text = Format(1350000 / (Read_WPC8763_EC(179) * 2), "0")
+            TextBox3.Text = Format(1350000 / (fan * 2), "0")
         End If
 
-        If Read_WPC8763_EC(181) = &HFF Then
+        fan = Read_WPC8763_EC(181)
+        If fan = &HFF Then
             TextBox4.Text = "Off"
+        ElseIf fan = 0 Then
+            TextBox4.Text = 0
         Else
-            TextBox4.Text = Format(1350000 / (Read_WPC8763_EC(181) * 2), "0")
+            TextBox4.Text = Format(1350000 / (fan * 2), "0")
         End If
 
         WriteRegValues()

@@ -60,6 +60,8 @@ Module Module1
             MsgBox("NOT A NORVORA TERMINAL")
             End
         End If
+        ' Holds the mutex until the form closes; once collected, it would let a second copy start.
+        GC.KeepAlive(m)
 
 	End Sub
 
@@ -79,8 +81,9 @@ Module Module1
 		sw.WriteLine("q")
 		sw.Close()
 
-        ' Waits for debug to exit so the dump file is complete before it is read.
-        Shell("debug < c:\j2temp.src > c:\j2temp.xxx", AppWinStyle.Hide, True)
+        ' Waits for debug to exit so the dump file is complete before it is read. The command
+        ' interpreter applies the redirections; a program started directly would not.
+        Shell("cmd /c debug < c:\j2temp.src > c:\j2temp.xxx", AppWinStyle.Hide, True)
 
         Dim sr As New StreamReader("c:\j2temp.xxx")
         Dim carray(65535) As Char

@@ -12,14 +12,17 @@ Module Module2
         regSubKey = regKey.OpenSubKey(subkey)
 
         Try
-            ' GetValue returns Nothing when the value is absent.
-            ReadFromRegistry = regSubKey.GetValue(key)
+            ' GetValue returns Nothing when the value is absent; a missing subkey reads the same.
+            If regSubKey IsNot Nothing Then ReadFromRegistry = regSubKey.GetValue(key)
         Catch ex As Exception
-            ReadDirItem(0) = regSubKey.GetValue(key)
+            ' A multi-string value is no String: its first item is returned.
+            ReadDirItem = regSubKey.GetValue(key)
+            regSubKey.Close()
             regKey.Close()
 
             Return ReadDirItem(0)
         End Try
+        If regSubKey IsNot Nothing Then regSubKey.Close()
         regKey.Close()
     End Function
 
@@ -30,24 +33,29 @@ Module Module2
         regSubKey = regKey.CreateSubKey(subkey)
 
         regSubKey.SetValue(key, write_data)
+        regSubKey.Close()
         regKey.Close()
     End Sub
 
     Public Function RegRead(ByVal key) As String
-        ' All RegRead and RegWrite values live under this one key.
-        RegRead = ReadFromRegistry("Hardware\Description\J2Health", key)
+        ' All RegRead and RegWrite values live under this one key, which keeps them across a
+        ' restart (the Hardware hive is built anew at each boot).
+        RegRead = ReadFromRegistry("Software\J2Health", key)
     End Function
 
     Public Sub RegWrite(ByVal key, ByVal write_data)
-        WriteToRegistry("Hardware\Description\J2Health", key, write_data)
+        WriteToRegistry("Software\J2Health", key, write_data)
     End Sub
 
     Public Sub RegDel(ByVal subkey, ByVal key)
         regKey = Registry.LocalMachine
-        regSubKey = regKey.CreateSubKey(subkey)
+        regSubKey = regKey.OpenSubKey(subkey, True)
 
-        ' False means a missing value is ignored rather than raising an error.
-        regSubKey.DeleteValue(key, False)
+        ' A missing subkey or value is ignored rather than raising an error.
+        If regSubKey IsNot Nothing Then
+            regSubKey.DeleteValue(key, False)
+            regSubKey.Close()
+        End If
         regKey.Close()
     End Sub
 End Module

@@ -1,6 +1,6 @@
-/* Stand-in for DOS DEBUG, as J2Health's ReadBiosMemory runs it: `debug < script > dump`, the
- * redirections given as arguments, since no command shell stands between. It carries out
- * r with a register name (the new value on the next line), d start end (in segment DS) and q.
+/* Stand-in for DOS DEBUG, as J2Health's ReadBiosMemory runs it through the command interpreter:
+ * `debug < script > dump`, commands from standard input, output to standard output. It carries
+ * out r with a register name (the new value on the next line), d start end (in segment DS) and q.
  * Segment F000 holds the BIOS image file named by J2_BIOS_IMAGE; bytes past its end, and all
  * other memory, read as 00. */
 #include <ctype.h>
@@ -51,20 +51,14 @@ static void dump(FILE *out, unsigned long start, unsigned long end)
     }
 }
 
-int main(int argc, char **argv)
+int main(void)
 {
     FILE *in = stdin, *out = stdout, *image;
     const char *path = getenv("J2_BIOS_IMAGE");
     char line[256], *name;
     unsigned long start, end;
-    int i, k;
+    int k;
 
-    for (i = 1; i + 1 < argc; i++) {
-        if (strcmp(argv[i], "<") == 0 && !(in = fopen(argv[++i], "r")))
-            return perror(argv[i]), 1;
-        else if (strcmp(argv[i], ">") == 0 && !(out = fopen(argv[++i], "wb")))
-            return perror(argv[i]), 1;
-    }
     if (path) {
         if (!(image = fopen(path, "rb")))
             return perror(path), 1;

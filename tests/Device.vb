@@ -19,7 +19,7 @@ Module Device
     ' file holding the sample of stubs/ with these lines after it.
     Function Fresh(ByVal ParamArray lines() As String) As String
         model = "" : Biosrev = ""
-        Registry.LocalMachine.DeleteSubKeyTree("Hardware\Description\J2Health", False)
+        Registry.LocalMachine.DeleteSubKeyTree("Software\J2Health", False)
         Dim state As String = Path.Combine(Folder, Guid.NewGuid().ToString() & ".txt")
         SetState(state, lines)
         Environment.SetEnvironmentVariable("J2_DEVICE_STATE", state)

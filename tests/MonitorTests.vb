@@ -15,6 +15,8 @@ Public Class MonitorTests
     <Fact>
     Sub Form560_shows_and_records_its_readings()
         Fresh()
+        ' No record yet reads as no value.
+        Assert.Null(RegRead("interval"))
         model = "560" : Biosrev = "1.2"
         Dim f As Form560 = Forms.Form560
         f.Show()
@@ -106,7 +108,7 @@ Public Class MonitorTests
     End Sub
 
     <Fact>
-    Sub Form580_alarms_outside_each_band()
+    Sub Form580_alarms_outside_each_band_and_for_a_stopped_fan()
         ' +5v at 5.26, -12v at -12.75, CPU at its limit of 90, fan at 1966 RPM; +3.3v at 3.30, -5v
         ' at -5.02 and the system at 38 stay in.
         Fresh("hwm 0 63 c5", "hwm 0 65 25", "smbus 3d 30 5a", "smbus 3d 21 fa")
@@ -122,18 +124,31 @@ Public Class MonitorTests
         Finally
             f.Close()
         End Try
+        ' A fan count of 0 is a stopped fan: 0 RPM, out of range.
+        Fresh("smbus 3d 21 0")
+        f = Forms.Form580
+        f.Show()
+        Try
+            Assert.Equal("0", f.TextBox11.Text)
+            Assert.StartsWith("0  ", Alarm("Fan Speed"))
+        Finally
+            f.Close()
+        End Try
     End Sub
 
     <Fact>
     Sub Form650_flags_a_pass_with_one_early_alarm_skips_an_Off_fan_and_shows_a_write_timeout()
-        ' The CPU, first of the pass, at its limit of 100; the system fan is Off; the controller
-        ' stays busy after a written byte past the 8192 polls of Write_WPC8763_EC.
-        Fresh("ec b2 64", "ecbusy 2000")
+        ' The CPU, first of the pass, at its limit of 100; the CPU fan's count is 0; the system fan
+        ' is Off; the controller stays busy after a written byte past the 8192 polls of
+        ' Write_WPC8763_EC.
+        Fresh("ec b2 64", "ec b3 0", "ecbusy 2000")
         Dim f As Form650 = Forms.Form650
         f.Show()
         Try
             Assert.StartsWith("100  ", Alarm("CPU Temperature"))
             Assert.Equal("yes", RegRead("Out of Range"))
+            Assert.Equal("0", f.TextBox3.Text)
+            Assert.StartsWith("0  ", Alarm("Fan Speed CPU"))
             Assert.Equal("Off", f.TextBox4.Text)
             Assert.Null(Alarm("Fan Speed System"))
             Assert.Equal("Error", f.Label22.Text)
@@ -147,16 +162,21 @@ Public Class MonitorTests
         ' A stored interval is no first run; the CPU at 95 is past its limit of 90.
         Fresh("hwm 0 29 5f")
         RegWrite("interval", "7")
-        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Hardware\Description\J2Health")
+        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\J2Health")
         key.SetValue("Temperature CPU °C", 95)
         key.SetValue("Temperature System °C", 1)
+        ' A multi-string value reads as its first item.
+        key.SetValue("BiosRev", New String() {"1.2", "1.1"})
+        Assert.Equal("1.2", RegRead("BiosRev"))
         Dim f As Form560 = Forms.Form560
         f.Show()
         Try
             Assert.Equal("7", f.TextBox12.Text)
             Assert.Null(RegRead("Temperature CPU °C MAX"))
             Assert.Null(RegRead("Model"))
-            ' The same reading is not written again; a changed one is.
+            ' The same reading is not written again; a changed one is. (Mono drops every handle of
+            ' a key when the program closes one, so the key is opened again.)
+            key = Registry.LocalMachine.OpenSubKey("Software\J2Health")
             Assert.Equal(RegistryValueKind.DWord, key.GetValueKind("Temperature CPU °C"))
             Assert.Equal("38", key.GetValue("Temperature System °C"))
             Assert.StartsWith("95  ", Alarm("CPU Temperature"))

@@ -65,7 +65,7 @@ Public Class StartTests
             Next
             XDoTool("mousemove --window " & stopButton & " 20 10 click 1")
             Assert.True(program.WaitForExit(10000))
-            Assert.Contains(">580<", File.ReadAllText(Path.Combine(program.StartInfo.WorkingDirectory, "LocalMachine", "hardware", "description", "j2health", "values.xml")))
+            Assert.Contains(">580<", File.ReadAllText(Path.Combine(program.StartInfo.WorkingDirectory, "LocalMachine", "software", "j2health", "values.xml")))
         Finally
             If Not program.HasExited Then program.Kill()
             tray.Kill()
