@@ -6,7 +6,13 @@ Public Class StartTests
     Private Shared Function Start(ByVal image As String) As String
         BiosImage(image)
         Dim shown As String = Nothing
+        ' A form's Load runs DoEvents, and so Idle, before it ends: the form is closed after it.
+        Dim loaded As Boolean = False
+        For Each f As Form In {Forms.Form560, Forms.Form580, Forms.Form650}
+            AddHandler f.Load, Sub() loaded = True
+        Next
         Dim closeForm As EventHandler = Sub(sender, e)
+                                            If Not loaded Then Exit Sub
                                             For Each f As Form In Application.OpenForms
                                                 shown = f.GetType().Name & ": " & f.Text
                                                 f.Close()
@@ -63,7 +69,12 @@ Public Class StartTests
                 If stopButton <> "" Then Exit For
                 Threading.Thread.Sleep(500)
             Next
-            XDoTool("mousemove --window " & stopButton & " 20 10 click 1")
+            ' The window may still be placing itself when the button first shows; the click is
+            ' given again until the program ends.
+            For i As Integer = 1 To 20
+                XDoTool("mousemove --window " & stopButton & " 20 10 click 1")
+                If program.WaitForExit(500) Then Exit For
+            Next
             Assert.True(program.WaitForExit(10000))
             Assert.Contains(">580<", File.ReadAllText(Path.Combine(program.StartInfo.WorkingDirectory, "LocalMachine", "software", "j2health", "values.xml")))
         Finally
