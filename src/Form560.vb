@@ -8,7 +8,7 @@ Public Class Form560
     Private temp1 As Long
     Private temp2 As Long
 
-    Private Sub Form3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form560_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Unlock()
         Try
             interval = RegRead("interval")
@@ -79,7 +79,7 @@ Public Class Form560
         Outp(&H2E, &HC2) : Outp(&H2F, Inp(&H2F) Or &HF)           ' unlock for 0x87
     End Sub
 
-    Private Sub Form3_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Form560_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
 
         If Me.WindowState = FormWindowState.Minimized Then
             NotifyIcon1.Visible = True
