@@ -48,18 +48,18 @@ Public Class Form560
         Dim BaseAddr As Short = Inp(&H2F) * 256
         Outp(&H2E, &H61)                      '            low byte Base 0x290, Reg 0x20, tempin1
         BaseAddr = BaseAddr + Inp(&H2F)
-        vin0 = GetData1(BaseAddr, &H20)
-        vin1 = GetData1(BaseAddr, &H21)
-        vin2 = GetData1(BaseAddr, &H22)
-        vin3 = GetData1(BaseAddr, &H23)
-        vin4 = GetData1(BaseAddr, &H24)
-        vin7 = GetData1(BaseAddr, &H27)
-        temp1 = GetData1(BaseAddr, &H29)
-        temp2 = GetData1(BaseAddr, &H2A)
+        vin0 = ReadMonitorRegister(BaseAddr, &H20)
+        vin1 = ReadMonitorRegister(BaseAddr, &H21)
+        vin2 = ReadMonitorRegister(BaseAddr, &H22)
+        vin3 = ReadMonitorRegister(BaseAddr, &H23)
+        vin4 = ReadMonitorRegister(BaseAddr, &H24)
+        vin7 = ReadMonitorRegister(BaseAddr, &H27)
+        temp1 = ReadMonitorRegister(BaseAddr, &H29)
+        temp2 = ReadMonitorRegister(BaseAddr, &H2A)
 
     End Sub
 
-    Private Function GetData1(ByVal addr As Object, ByVal reg As Object) As Long      'get device temperature and fan rpm
+    Private Function ReadMonitorRegister(ByVal addr As Object, ByVal reg As Object) As Long      'get device temperature and fan rpm
         ' The chip exposes its registers through an index/data pair: the register number goes to
         ' base+5, then the value is read from base+6. With base 0x290 these are ports 0x295 and
         ' 0x296.
