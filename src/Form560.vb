@@ -67,7 +67,6 @@ Public Class Form560
     End Function
 
     Private Sub Unlock()
-        Dim addr As Byte = &H2E
         ' Config mode must be entered before any other access to ports 0x2E/0x2F, including the
         ' base-address read in GetData.
         Outp(&H2E, &H87) : Outp(&H2E, &H1) : Outp(&H2E, &H55) : Outp(&H2E, &H55)   'configuration mode enter mode
