@@ -182,12 +182,12 @@ Public Class Form560
         Select Case type
             Case "v"                         'regular voltage type
                 ' Out of range beyond ±5% of nominal, e.g. 5 V alarms above 5.25 or below 4.75.
-                If Convert.ToDouble(CDec(data)) > Convert.ToDouble(limit) * 1.05 Or Convert.ToDouble(CDec(data)) < Convert.ToDouble(limit) * 0.95 Then
+                If CDec(data) > limit * 1.05 Or CDec(data) < limit * 0.95 Then
                     RegWrite("Out of Range " & desc, data & "  " & Now)
                     RegWrite("Out of Range", "yes")
                 End If
             Case "-v"                        'negative voltage type -12
-                If Convert.ToDouble(CDec(data)) < Convert.ToDouble(limit) * 1.05 Or Convert.ToDouble(CDec(data)) > Convert.ToDouble(limit) * 0.95 Then
+                If CDec(data) < limit * 1.05 Or CDec(data) > limit * 0.95 Then
                     RegWrite("Out of Range " & desc, data & "  " & Now)
                     RegWrite("Out of Range", "yes")
                 End If

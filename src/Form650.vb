@@ -187,7 +187,7 @@ WaitReady:
             Case "v"
                 ' A voltage passes within ±5% of its limit. For a limit of 5 that is 4.75 to 5.25
                 ' inclusive.
-                If CDec(data) > (CDbl(limit) * 1.05) Or (CDec(data) < (CDbl(limit) * 0.95)) Then
+                If CDec(data) > limit * 1.05 Or (CDec(data) < limit * 0.95) Then
                     ' This per-sensor entry is written only when the reading is out of range, and
                     ' it is not cleared here.
                     RegWrite("Out of Range " & desc, data & "  " & Now)
@@ -195,7 +195,7 @@ WaitReady:
                 End If
 
             Case "-v"
-                If CDec(data) < (CDbl(limit) * 1.05) Or (CDec(data) > (CDbl(limit) * 0.95)) Then
+                If CDec(data) < limit * 1.05 Or (CDec(data) > limit * 0.95) Then
                     RegWrite("Out of Range " & desc, data & "  " & Now)
                     RegWrite("Out of Range", "yes")
                 End If
