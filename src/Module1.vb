@@ -129,7 +129,7 @@ Module Module1
 
 		' Mid is 1-based, so with the signature found at 100 and jump 6, the text starts at index
 		' 105.
-		Biosrev = Mid(contents, CInt(strPosition + jump), leng)
+		Biosrev = Mid(contents, strPosition + jump, leng)
 		Return True
 	End Function
 
