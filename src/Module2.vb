@@ -39,7 +39,7 @@ Module Module2
 
     Public Function RegRead(ByVal key) As String
         ' All RegRead and RegWrite values live under this one key, which keeps them across a
-        ' restart (the Hardware hive is built anew at each boot).
+        ' restart.
         RegRead = ReadFromRegistry("Software\J2Health", key)
     End Function
 
